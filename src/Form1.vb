@@ -60,8 +60,9 @@ Public Class Form1
     Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         ' The same handler serves every stage. sNo 0 means a results page for row sitoNo has
         ' loaded, 1 means the shortener form is open, and 2 means it has returned its result.
-        ' Other completions are ignored unless their URL equals myURL.
-        If sNo = 0 Then
+        ' Other completions are ignored unless their URL equals myURL; after the last row, sitoNo
+        ' is past UBound, so a completion at stage 0 is ignored too.
+        If sNo = 0 And sitoNo <= UBound(wSite) Then
             Label1.Text = "只今、" & wSite(sitoNo, 0).Trim & "を検索中"
             '検索件数
             If google Then
