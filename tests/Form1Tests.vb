@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 Imports _41_Sft_11
@@ -13,19 +14,34 @@ Public Class Form1Tests
 
     Private ReadOnly errors As New List(Of Exception)
 
-    ' Types the keyword, picks the engine and presses 検索開始, then pumps messages until the
-    ' search is done (or 30 seconds have passed).
-    Private Sub Search(form As Form1, keyword As String, yahoo As Boolean)
+    ' Shows a Form1, types the keyword, picks the engine and presses 検索開始, then waits until the
+    ' search is done.
+    Private Function Searched(keyword As String, yahoo As Boolean) As Form1
         AddHandler Application.ThreadException, Sub(sender, e) errors.Add(e.Exception)
+        Dim form As New Form1()
+        form.Show()
         form.TextBox1.Text = keyword
         form.RadioButton1.Checked = Not yahoo
         form.RadioButton2.Checked = yahoo
         form.Button1.PerformClick()
-        Dim timeout As Date = Date.Now.AddSeconds(30)
-        Do While form.Label1.Text <> "検索が完了しました" AndAlso Date.Now < timeout
+        Pump(Function() form.Label1.Text = "検索が完了しました")
+        Return form
+    End Function
+
+    ' Pumps messages until done says so or the seconds have passed, then once more.
+    Private Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Double = 30)
+        Dim timeout As Date = Date.Now.AddSeconds(seconds)
+        Do While Not done() AndAlso Date.Now < timeout
             Application.DoEvents()
         Loop
         Application.DoEvents()
+    End Sub
+
+    ' A click on ListBox1, as the mouse raises it.
+    Private Shared Sub ClickList(form As Form1, index As Integer)
+        form.ListBox1.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ListBox1, {EventArgs.Empty})
+        Pump(Function() False, 0.5)
     End Sub
 
     ' 15 lines from high count to low, each with the count that pages.txt gives and a short link
@@ -49,28 +65,67 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub GoogleSearchListsSitesByCount()
-        Using form As New Form1()
-            form.Show()
-            Search(form, "listbox", yahoo:=False)
+        Using form As Form1 = Searched("listbox", yahoo:=False)
             AssertListed(form, ListBoxHits)
         End Using
     End Sub
 
     <Fact>
     Public Sub YahooSearchListsSitesByCount()
-        Using form As New Form1()
-            form.Show()
-            Search(form, "listbox", yahoo:=True)
+        Using form As Form1 = Searched("listbox", yahoo:=True)
             AssertListed(form, ListBoxHits)
         End Using
     End Sub
 
     <Fact>
     Public Sub KeywordFoundNowhereListsEverySiteWithNoHits()
+        Using form As Form1 = Searched("存在しない語", yahoo:=False)
+            AssertListed(form, New Dictionary(Of String, Integer))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnLineOpensItsResult()
+        Using form As Form1 = Searched("listbox", yahoo:=False)
+            ClickList(form, -1)
+            ClickList(form, form.ListBox1.Items.Count - 1)
+            Assert.Equal("about:blank", form.WebBrowser1.Url.ToString())
+            ClickList(form, form.ListBox1.Items.Cast(Of String).ToList().FindIndex(Function(line) line.Contains("DOBON.NET")))
+            Assert.Equal("https://www.google.co.jp/search?ie=UTF-8&q=+site:dobon.net/+listbox", form.WebBrowser1.Url.ToString())
+            Assert.Empty(errors)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BackAndForwardMoveTheBrowser()
         Using form As New Form1()
             form.Show()
-            Search(form, "存在しない語", yahoo:=False)
-            AssertListed(form, New Dictionary(Of String, Integer))
+            form.Button3.PerformClick()
+            Pump(Function() False, 0.5)
+            Assert.Null(form.WebBrowser1.Url)
+        End Using
+        Using form As Form1 = Searched("listbox", yahoo:=False)
+            ClickList(form, 0)
+            Dim result As Uri = form.WebBrowser1.Url
+            form.Button3.PerformClick()
+            Pump(Function() False, 0.5)
+            Assert.Equal("about:blank", form.WebBrowser1.Url.ToString())
+            form.Button4.PerformClick()
+            Pump(Function() False, 0.5)
+            Assert.Equal(result, form.WebBrowser1.Url)
+            Assert.Empty(errors)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyPutsTheListOnTheClipboard()
+        Using form As Form1 = Searched("listbox", yahoo:=False)
+            form.Button2.PerformClick()
+            Dim expected As String = "ちょっと便利なサイト内検索ソフト(08_Int_25)を使って、" & vbCrLf & "キーワード【listbox】での検索結果" & vbCrLf & vbCrLf
+            For Each line As String In form.ListBox1.Items
+                expected &= line & vbCrLf
+            Next
+            Assert.Equal(expected, Clipboard.GetText())
         End Using
     End Sub
 
