@@ -84,7 +84,7 @@ Public Class Form1
                 If tempNo > 1 Then
 
                     tempSt = tempSt.Substring(0, tempNo - 1).Replace("約 ", "").Trim()
-                    Dim ww As Integer = CInt(tempSt)
+                    Dim ww As Long = CLng(tempSt)
                     wSite(sitoNo, 3) = ww.ToString()
 
                     sNo = 1
@@ -107,7 +107,7 @@ Public Class Form1
 
                 tempSt = tempSt.Substring(0, tempNo)
                 tempSt = tempSt.Substring(0, tempNo).Replace("約", "").Trim()
-                Dim ww As Integer = CInt(tempSt)
+                Dim ww As Long = CLng(tempSt)
                 wSite(sitoNo, 3) = ww.ToString()
 
                 sNo = 1
@@ -153,9 +153,9 @@ Public Class Form1
         For Each s In SortList
             sortString = s.Split(","c)
             temp = ""
-            temp = Format(CInt(wSite(CInt(sortString(1)), 3)), " #,##0 件   ")
+            temp = Format(CLng(wSite(CInt(sortString(1)), 3)), " #,##0 件   ")
             ' Counts are right-aligned to the width of the whole-web count in row 0, plus 2.
-            tempOffset = Format(CInt(wSite(0, 3)), " #,##0 件   ").Length
+            tempOffset = Format(CLng(wSite(0, 3)), " #,##0 件   ").Length
 
             ' Fields are separated by tabs: count, site name, short link. ListBox1_Click splits on
             ' tabs and opens field 2.

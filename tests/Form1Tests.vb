@@ -8,9 +8,11 @@ Imports _41_Sft_11
 Public Class Form1Tests
 
     ' Hits for "listbox" in stubs/Engine/pages.txt, by site name; every other site has none.
-    Private Shared ReadOnly ListBoxHits As New Dictionary(Of String, Integer) From {
+    Private Shared ReadOnly ListBoxHits As New Dictionary(Of String, Long) From {
         {"■ウェブ全体", 15}, {"DOBON.NET", 5}, {"★サンプル集(管理人)", 3}, {"●msdn.microsoft.com/", 2},
         {"わんくま同盟のBBS", 1}, {"Programing Library", 1}, {"C# と VB.NETの入門サイト", 1}}
+    ' Hits for "ニュース": more than an Integer holds, all on the whole web.
+    Private Shared ReadOnly NewsHits As New Dictionary(Of String, Long) From {{"■ウェブ全体", 2300000000}}
 
     Private ReadOnly errors As New List(Of Exception)
 
@@ -46,15 +48,15 @@ Public Class Form1Tests
 
     ' 15 lines from high count to low, each with the count that pages.txt gives and a short link
     ' exactly where there are hits, and no exception on the way.
-    Private Sub AssertListed(form As Form1, hits As Dictionary(Of String, Integer))
+    Private Sub AssertListed(form As Form1, hits As Dictionary(Of String, Long))
         Assert.Empty(errors)
         Assert.Equal("検索が完了しました", form.Label1.Text)
         Assert.Equal(15, form.ListBox1.Items.Count)
-        Dim before As Integer = Integer.MaxValue
+        Dim before As Long = Long.MaxValue
         For Each line As String In form.ListBox1.Items
             Dim fields As String() = line.Split(ControlChars.Tab)
-            Dim count As Integer = CInt(fields(0).Replace("件", ""))
-            Dim expected As Integer = 0
+            Dim count As Long = CLng(fields(0).Replace("件", ""))
+            Dim expected As Long = 0
             hits.TryGetValue(fields(1).Trim(), expected)
             Assert.Equal(expected, count)
             Assert.True(count <= before, "not ordered by count: " & line)
@@ -68,6 +70,9 @@ Public Class Form1Tests
         Using form As Form1 = Searched("listbox", yahoo:=False)
             AssertListed(form, ListBoxHits)
         End Using
+        Using form As Form1 = Searched("ニュース", yahoo:=False)
+            AssertListed(form, NewsHits)
+        End Using
     End Sub
 
     <Fact>
@@ -75,12 +80,15 @@ Public Class Form1Tests
         Using form As Form1 = Searched("listbox", yahoo:=True)
             AssertListed(form, ListBoxHits)
         End Using
+        Using form As Form1 = Searched("ニュース", yahoo:=True)
+            AssertListed(form, NewsHits)
+        End Using
     End Sub
 
     <Fact>
     Public Sub KeywordFoundNowhereListsEverySiteWithNoHits()
         Using form As Form1 = Searched("存在しない語", yahoo:=False)
-            AssertListed(form, New Dictionary(Of String, Integer))
+            AssertListed(form, New Dictionary(Of String, Long))
         End Using
     End Sub
 

@@ -6,7 +6,8 @@ Imports System.Web
 
 Friend Module Sites
 
-    ' One page a line: its address, a space and its text.
+    ' One page a line: its address, a space and its text. A line that begins with a number and a space
+    ' stands for that many pages like it.
     Private ReadOnly pages As String() = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(GetType(Sites).Assembly.Location), "pages.txt"))
     ' Long addresses by their short code.
     Private ReadOnly shortened As New Dictionary(Of String, String)
@@ -16,7 +17,7 @@ Friend Module Sites
     Function Answer(url As String, body As String) As String
         Dim address As New Uri(url)
         Dim query = HttpUtility.ParseQueryString(address.Query)
-        Dim hits As Integer
+        Dim hits As Long
         Select Case address.Host & address.AbsolutePath
             Case "www.google.co.jp/search"
                 hits = Count(query("q"))
@@ -40,14 +41,16 @@ Friend Module Sites
 
     ' A term site:PREFIX keeps the pages whose address without its scheme starts with PREFIX; every
     ' other term must occur in the page's text, ignoring case.
-    Private Function Count(query As String) As Integer
+    Private Function Count(query As String) As Long
         Dim terms As String() = query.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-        Return pages.Count(Function(page)
+        Return pages.Sum(Function(page)
                                Dim parts As String() = page.Split(New Char() {" "c}, 2)
+                               Dim copies As Long
+                               If Long.TryParse(parts(0), copies) Then parts = parts(1).Split(New Char() {" "c}, 2) Else copies = 1
                                Dim place As String = parts(0).Substring(parts(0).IndexOf("://") + 3)
-                               Return terms.All(Function(term) If(term.StartsWith("site:"),
+                               Return If(terms.All(Function(term) If(term.StartsWith("site:"),
                                    place.StartsWith(term.Substring(5), StringComparison.Ordinal),
-                                   parts(1).IndexOf(term, StringComparison.OrdinalIgnoreCase) >= 0))
+                                   parts(1).IndexOf(term, StringComparison.OrdinalIgnoreCase) >= 0)), copies, 0)
                            End Function)
     End Function
 End Module
