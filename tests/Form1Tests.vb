@@ -65,22 +65,14 @@ Public Class Form1Tests
         Next
     End Sub
 
-    <Fact>
-    Public Sub GoogleSearchListsSitesByCount()
-        Using form As Form1 = Searched("listbox", yahoo:=False)
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub SearchListsSitesByCount(yahoo As Boolean)
+        Using form As Form1 = Searched("listbox", yahoo)
             AssertListed(form, ListBoxHits)
         End Using
-        Using form As Form1 = Searched("ニュース", yahoo:=False)
-            AssertListed(form, NewsHits)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub YahooSearchListsSitesByCount()
-        Using form As Form1 = Searched("listbox", yahoo:=True)
-            AssertListed(form, ListBoxHits)
-        End Using
-        Using form As Form1 = Searched("ニュース", yahoo:=True)
+        Using form As Form1 = Searched("ニュース", yahoo)
             AssertListed(form, NewsHits)
         End Using
     End Sub
