@@ -16,7 +16,7 @@ Public Class Form1
     Private myURL As String        'アドレスバーのアドレス
     '-------------------------------------------------------
     Private sNo As Integer = 0 '検索サイト番号 0-2
-    Private sitoNo As Integer = 0    'ウエブページの番号
+    Private siteNo As Integer = 0    'ウエブページの番号
     Private google As Boolean = True
     '       0 検索用主語, 1 検索用副題, 2 検索用アドレス
     '       3 検索結果数, 4 URL短縮数
@@ -52,30 +52,30 @@ Public Class Form1
         ' Both counters are reset before the first request so that the new run starts from row 0
         ' at stage 0.
         sNo = 0
-        sitoNo = 0
-        Label1.Text = "只今、" & wSite(sitoNo, 0).Trim & "を検索中"
-        WebBrowser1.Navigate(wSite(sitoNo, 2))
+        siteNo = 0
+        Label1.Text = "只今、" & wSite(siteNo, 0).Trim & "を検索中"
+        WebBrowser1.Navigate(wSite(siteNo, 2))
     End Sub
 
     Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        ' The same handler serves every stage. sNo 0 means a results page for row sitoNo has
+        ' The same handler serves every stage. sNo 0 means a results page for row siteNo has
         ' loaded, 1 means the shortener form is open, and 2 means it has returned its result.
-        ' Other completions are ignored unless their URL equals myURL; after the last row, sitoNo
+        ' Other completions are ignored unless their URL equals myURL; after the last row, siteNo
         ' is past UBound, so a completion at stage 0 is ignored too.
-        If sNo = 0 And sitoNo <= UBound(wSite) Then
-            Label1.Text = "只今、" & wSite(sitoNo, 0).Trim & "を検索中"
+        If sNo = 0 And siteNo <= UBound(wSite) Then
+            Label1.Text = "只今、" & wSite(siteNo, 0).Trim & "を検索中"
             '検索件数
             If google Then
                 If WebBrowser1.Document.GetElementById("resultStats") Is Nothing Then
                     ' With no hit count, the row is ranked with 0 and an empty short link. It
                     ' skips the shortener and moves straight to the next row.
-                    wSite(sitoNo, 2) = "" : wSite(sitoNo, 3) = "0" : wSite(sitoNo, 4) = ""
-                    SortList.Add(wSite(sitoNo, 3).PadLeft(12, "0"c) & "," & sitoNo.ToString)
+                    wSite(siteNo, 2) = "" : wSite(siteNo, 3) = "0" : wSite(siteNo, 4) = ""
+                    SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
                     sNo = 0
-                    sitoNo = sitoNo + 1
+                    siteNo = siteNo + 1
                     ' UBound is 14, so finishing row 14 ends the run.
-                    If sitoNo > UBound(wSite) Then TextWrite() : Exit Sub
-                    WebBrowser1.Navigate(wSite(sitoNo, 2))
+                    If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
+                    WebBrowser1.Navigate(wSite(siteNo, 2))
                     Exit Sub
                 End If
                 Dim tempSt As String = WebBrowser1.Document.GetElementById("resultStats").InnerText
@@ -85,7 +85,7 @@ Public Class Form1
 
                     tempSt = tempSt.Substring(0, tempNo - 1).Replace("約 ", "").Trim()
                     Dim ww As Long = CLng(tempSt)
-                    wSite(sitoNo, 3) = ww.ToString()
+                    wSite(siteNo, 3) = ww.ToString()
 
                     sNo = 1
                     WebBrowser1.ScriptErrorsSuppressed = True
@@ -96,19 +96,19 @@ Public Class Form1
                 Dim tempSt As String = WebBrowser1.Document.GetElementById("Sf2").InnerText
                 Dim tempNo As Integer = tempSt.IndexOf("件")
                 If tempNo < 1 Then
-                    wSite(sitoNo, 2) = "" : wSite(sitoNo, 3) = "0" : wSite(sitoNo, 4) = ""
-                    SortList.Add(wSite(sitoNo, 3).PadLeft(12, "0"c) & "," & sitoNo.ToString)
+                    wSite(siteNo, 2) = "" : wSite(siteNo, 3) = "0" : wSite(siteNo, 4) = ""
+                    SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
                     sNo = 0
-                    sitoNo = sitoNo + 1
-                    If sitoNo > UBound(wSite) Then TextWrite() : Exit Sub
-                    WebBrowser1.Navigate(wSite(sitoNo, 2))
+                    siteNo = siteNo + 1
+                    If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
+                    WebBrowser1.Navigate(wSite(siteNo, 2))
                     Exit Sub
                 End If
 
                 tempSt = tempSt.Substring(0, tempNo)
                 tempSt = tempSt.Substring(0, tempNo).Replace("約", "").Trim()
                 Dim ww As Long = CLng(tempSt)
-                wSite(sitoNo, 3) = ww.ToString()
+                wSite(siteNo, 3) = ww.ToString()
 
                 sNo = 1
                 WebBrowser1.ScriptErrorsSuppressed = True
@@ -118,7 +118,7 @@ Public Class Form1
 
         ElseIf e.Url.ToString = myURL And sNo = 1 Then
             ' Puts this row's search link into the shortener's "url" field.
-            WebBrowser1.Document.GetElementsByTagName("input")("url").SetAttribute("value", wSite(sitoNo, 2))
+            WebBrowser1.Document.GetElementsByTagName("input")("url").SetAttribute("value", wSite(siteNo, 2))
             WebBrowser1.Document.Forms(0).InvokeMember("submit")
             ' The next completion should come from this page, so it becomes the expected URL for
             ' stage 2.
@@ -127,14 +127,14 @@ Public Class Form1
         ElseIf e.Url.ToString = myURL And sNo = 2 Then
             '書く処理
             Dim hozon As String = WebBrowser1.Document.GetElementById("short_url").GetAttribute("value")
-            wSite(sitoNo, 4) = hozon
+            wSite(siteNo, 4) = hozon
             ' The count is padded to 12 digits so that sorting the strings gives numeric order.
             ' For example, 1234 for row 3 becomes "000000001234,3".
-            SortList.Add(wSite(sitoNo, 3).PadLeft(12, "0"c) & "," & sitoNo.ToString)
+            SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
             sNo = 0
-            sitoNo = sitoNo + 1
-            If sitoNo > UBound(wSite) Then TextWrite() : Exit Sub
-            WebBrowser1.Navigate(wSite(sitoNo, 2))
+            siteNo = siteNo + 1
+            If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
+            WebBrowser1.Navigate(wSite(siteNo, 2))
         End If
     End Sub
 
@@ -165,9 +165,9 @@ Public Class Form1
     End Sub
 
     Private Sub ListBox1_Click(sender As Object, e As EventArgs) Handles ListBox1.Click
-        Dim Amozon As String = ListBox1.Text
-        Dim links() As String = Amozon.Split(CChar(vbTab))
-        If Amozon.Length = 0 Then Exit Sub
+        Dim lineText As String = ListBox1.Text
+        Dim links() As String = lineText.Split(CChar(vbTab))
+        If lineText.Length = 0 Then Exit Sub
         ' A row with no hits has an empty short link, so it opens nothing.
         If links(2).Trim.Length > 4 Then
             If CheckBox1.Checked Then
