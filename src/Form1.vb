@@ -15,7 +15,7 @@ Public Class Form1
     ''' </summary>
     Private myURL As String        'アドレスバーのアドレス
     '-------------------------------------------------------
-    Private sNo As Integer = 0 '検索サイト番号 0-2
+    Private stage As Integer = 0 '処理の段階 0-2
     Private siteNo As Integer = 0    'ウエブページの番号
     Private google As Boolean = True
     '       0 検索用主語, 1 検索用副題, 2 検索用アドレス
@@ -51,18 +51,18 @@ Public Class Form1
         Next
         ' Both counters are reset before the first request so that the new run starts from row 0
         ' at stage 0.
-        sNo = 0
+        stage = 0
         siteNo = 0
         Label1.Text = "只今、" & wSite(siteNo, 0).Trim & "を検索中"
         WebBrowser1.Navigate(wSite(siteNo, 2))
     End Sub
 
     Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        ' The same handler serves every stage. sNo 0 means a results page for row siteNo has
+        ' The same handler serves every stage. Stage 0 means a results page for row siteNo has
         ' loaded, 1 means the shortener form is open, and 2 means it has returned its result.
         ' Other completions are ignored unless their URL equals myURL; after the last row, siteNo
         ' is past UBound, so a completion at stage 0 is ignored too.
-        If sNo = 0 And siteNo <= UBound(wSite) Then
+        If stage = 0 And siteNo <= UBound(wSite) Then
             Label1.Text = "只今、" & wSite(siteNo, 0).Trim & "を検索中"
             '検索件数
             If google Then
@@ -71,7 +71,7 @@ Public Class Form1
                     ' skips the shortener and moves straight to the next row.
                     wSite(siteNo, 2) = "" : wSite(siteNo, 3) = "0" : wSite(siteNo, 4) = ""
                     SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
-                    sNo = 0
+                    stage = 0
                     siteNo = siteNo + 1
                     ' UBound is 14, so finishing row 14 ends the run.
                     If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
@@ -87,7 +87,7 @@ Public Class Form1
                     Dim ww As Long = CLng(tempSt)
                     wSite(siteNo, 3) = ww.ToString()
 
-                    sNo = 1
+                    stage = 1
                     WebBrowser1.ScriptErrorsSuppressed = True
                     myURL = "http://is.gd/"
                     WebBrowser1.Navigate(myURL)
@@ -98,7 +98,7 @@ Public Class Form1
                 If tempNo < 1 Then
                     wSite(siteNo, 2) = "" : wSite(siteNo, 3) = "0" : wSite(siteNo, 4) = ""
                     SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
-                    sNo = 0
+                    stage = 0
                     siteNo = siteNo + 1
                     If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
                     WebBrowser1.Navigate(wSite(siteNo, 2))
@@ -110,28 +110,28 @@ Public Class Form1
                 Dim ww As Long = CLng(tempSt)
                 wSite(siteNo, 3) = ww.ToString()
 
-                sNo = 1
+                stage = 1
                 WebBrowser1.ScriptErrorsSuppressed = True
                 myURL = "http://is.gd/"
                 WebBrowser1.Navigate(myURL)
             End If
 
-        ElseIf e.Url.ToString = myURL And sNo = 1 Then
+        ElseIf e.Url.ToString = myURL And stage = 1 Then
             ' Puts this row's search link into the shortener's "url" field.
             WebBrowser1.Document.GetElementsByTagName("input")("url").SetAttribute("value", wSite(siteNo, 2))
             WebBrowser1.Document.Forms(0).InvokeMember("submit")
             ' The next completion should come from this page, so it becomes the expected URL for
             ' stage 2.
             myURL = "http://is.gd/create.php"
-            sNo = 2
-        ElseIf e.Url.ToString = myURL And sNo = 2 Then
+            stage = 2
+        ElseIf e.Url.ToString = myURL And stage = 2 Then
             '書く処理
             Dim hozon As String = WebBrowser1.Document.GetElementById("short_url").GetAttribute("value")
             wSite(siteNo, 4) = hozon
             ' The count is padded to 12 digits so that sorting the strings gives numeric order.
             ' For example, 1234 for row 3 becomes "000000001234,3".
             SortList.Add(wSite(siteNo, 3).PadLeft(12, "0"c) & "," & siteNo.ToString)
-            sNo = 0
+            stage = 0
             siteNo = siteNo + 1
             If siteNo > UBound(wSite) Then TextWrite() : Exit Sub
             WebBrowser1.Navigate(wSite(siteNo, 2))
