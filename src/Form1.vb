@@ -84,8 +84,7 @@ Public Class Form1
                 If tempNo > 1 Then
 
                     tempSt = tempSt.Substring(0, tempNo - 1).Replace("約 ", "").Trim()
-                    Dim ww As Long = CLng(tempSt)
-                    wSite(siteNo, 3) = ww.ToString()
+                    wSite(siteNo, 3) = CLng(tempSt).ToString()
 
                     stage = 1
                     WebBrowser1.ScriptErrorsSuppressed = True
@@ -105,10 +104,8 @@ Public Class Form1
                     Exit Sub
                 End If
 
-                tempSt = tempSt.Substring(0, tempNo)
                 tempSt = tempSt.Substring(0, tempNo).Replace("約", "").Trim()
-                Dim ww As Long = CLng(tempSt)
-                wSite(siteNo, 3) = ww.ToString()
+                wSite(siteNo, 3) = CLng(tempSt).ToString()
 
                 stage = 1
                 WebBrowser1.ScriptErrorsSuppressed = True
@@ -152,7 +149,6 @@ Public Class Form1
         Dim tempOffset As Integer
         For Each s In SortList
             sortString = s.Split(","c)
-            temp = ""
             temp = Format(CLng(wSite(CInt(sortString(1)), 3)), " #,##0 件   ")
             ' Counts are right-aligned to the width of the whole-web count in row 0, plus 2.
             tempOffset = Format(CLng(wSite(0, 3)), " #,##0 件   ").Length
